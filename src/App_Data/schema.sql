@@ -1,0 +1,69 @@
+-- The tables and columns that the Nursing Station master page reads.
+CREATE TABLE HOSPITAL (
+    HospitalName TEXT NOT NULL DEFAULT '',
+    HospitalAddress1 TEXT,
+    HospitalAddress2 TEXT,
+    HospitalAddress3 TEXT,
+    HospitalAddress4 TEXT,
+    UserLoginValidityIntervel INTEGER NOT NULL DEFAULT 0,
+    CentralHospital INTEGER NOT NULL DEFAULT 0
+);
+
+CREATE TABLE MULTI_HOSPITAL (
+    MH_Code TEXT PRIMARY KEY,
+    MultiHospitalName TEXT NOT NULL DEFAULT '',
+    MultiAddress1 TEXT,
+    MultiAddress2 TEXT,
+    MultiAddress3 TEXT,
+    MultiAddress4 TEXT
+);
+
+CREATE TABLE OUTLET (
+    OU_CODE TEXT PRIMARY KEY,
+    OUC_DESC TEXT NOT NULL DEFAULT '',
+    HO_CODE TEXT,
+    OU_TYPE TEXT,
+    OU_CATEGORY TEXT,
+    OU_BLOCKED TEXT NOT NULL DEFAULT 'N',
+    ENABLENOTIFICATION TEXT,
+    OU_PHCODE TEXT,
+    CN_PHCODE TEXT
+);
+
+CREATE TABLE DOCTOR (
+    DO_CODE TEXT PRIMARY KEY,
+    DOC_NAME TEXT NOT NULL DEFAULT '',
+    DO_CATEGORY TEXT,
+    DO_BLOCKED TEXT NOT NULL DEFAULT 'N',
+    SP_CODE TEXT
+);
+
+CREATE TABLE MARKED_DOCTOR (
+    US_CODE TEXT NOT NULL,
+    DO_CODE TEXT NOT NULL
+);
+
+CREATE TABLE MENU_GROUP (
+    MenuGroupId INTEGER PRIMARY KEY,
+    MenuGroup TEXT NOT NULL DEFAULT ''
+);
+
+CREATE TABLE MENU (
+    MenuId INTEGER PRIMARY KEY,
+    MenuGroupId INTEGER NOT NULL,
+    MenuName TEXT NOT NULL DEFAULT '',
+    MenuUrl TEXT NOT NULL DEFAULT '',
+    ReportCode INTEGER NOT NULL DEFAULT 0,
+    Module TEXT NOT NULL DEFAULT '',
+    MenuType TEXT NOT NULL DEFAULT '',
+    CMENU_UNIQUEID TEXT NOT NULL DEFAULT '',
+    WMC_TOOLBUTTON TEXT NOT NULL DEFAULT 'N'
+);
+
+-- RIGHTS holds the letters of the rights that the user has on the menu item, such as R.
+CREATE TABLE USER_MENU_RIGHTS (
+    HO_CODE TEXT NOT NULL,
+    US_CODE TEXT NOT NULL,
+    MenuId INTEGER NOT NULL,
+    RIGHTS TEXT NOT NULL DEFAULT ''
+);

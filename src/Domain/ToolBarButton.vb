@@ -1,0 +1,8 @@
+Namespace Cylaza.Sysatro.CAS.Domain
+    Public Class ToolBarButton
+        Public Property ButtonCaption As String
+        Public Property ButtonUrl As String
+        Public Property ButtonId As String
+        Public Property ButtonTooltip As String
+    End Class
+End Namespace
