@@ -78,7 +78,7 @@ Public Class BLLTests
     Public Sub AddToLogFileAppendsADatedLine()
         Dim logFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App_Data", "NS.log")
         File.Delete(logFile)
-        Call New GenFunction().AddToLogFile("Method : LoadMenu", New InvalidOperationException("no table"), "a", "b")
+        Call New GenFunction().AddToLogFile("Method : LoadMenu", New InvalidOperationException("no" & vbCrLf & "table"), "a", "b")
         Dim line As String = File.ReadAllLines(logFile).Single()
         Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d Method : LoadMenu \| System.InvalidOperationException: no table \| a \| b$", line)
     End Sub
