@@ -156,6 +156,7 @@ Partial Public Class NS_NursesHome
             Next
 
             divHTML += "</ul>"
+            divDocSel.InnerHtml = divHTML
         End If
 
     End Sub

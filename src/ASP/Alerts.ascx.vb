@@ -3,10 +3,6 @@ Namespace ASP
     Public Class uicomponents_alerts_ascx
         Inherits Global.System.Web.UI.UserControl
 
-        Public Sub New()
-            Me.AppRelativeVirtualPath = "~/UIComponents/Alerts.ascx"
-        End Sub
-
         Public Property PingInterval As Integer
 
         Public Property CurrentModule As String

@@ -157,13 +157,13 @@ Namespace ASP
             parameterContainer.Controls(4).RenderControl(__w)
             parameterContainer.Controls(5).RenderControl(__w)
             ' The head markup comes from consecutive slices of one resource. The first slice is 0
-            ' to 13101, and 13101 + 18969 = 32070 is where the form's first slice begins. Changing
+            ' to 158, and 158 + 585 = 743 is where the form's first slice begins. Changing
             ' any slice length moves every later offset.
-            Me.WriteUTF8ResourceString(__w, 0, 13101, True)
+            Me.WriteUTF8ResourceString(__w, 0, 158, True)
             ' The session outlet code is written as-is between two resource slices. A missing key
             ' gives Nothing, which writes nothing.
             __w.Write(Me.Session("OutletCode"))
-            Me.WriteUTF8ResourceString(__w, 13101, 18969, True)
+            Me.WriteUTF8ResourceString(__w, 158, 585, True)
             parameterContainer.Controls(6).RenderControl(__w)
         End Sub
 
@@ -377,10 +377,10 @@ Namespace ASP
             parameterContainer.Controls(2).RenderControl(__w)
             __w.Write(vbCrLf & "                ")
             parameterContainer.Controls(3).RenderControl(__w)
-            ' Form slices continue the same resource: 32070 + 545 = 32615, 32615 + 482 = 33097,
-            ' 33097 + 340 = 33437, 33437 + 329 = 33766, 33766 + 319 = 34085. They end at 34085 +
-            ' 1004 = 35089.
-            Me.WriteUTF8ResourceString(__w, 32070, 545, True)
+            ' Form slices continue the same resource: 743 + 93 = 836, 836 + 151 = 987,
+            ' 987 + 113 = 1100, 1100 + 28 = 1128, 1128 + 114 = 1242. They end at 1242 +
+            ' 41 = 1283.
+            Me.WriteUTF8ResourceString(__w, 743, 93, True)
             parameterContainer.Controls(4).RenderControl(__w)
             __w.Write(vbCrLf & "            <div id=""divnotification"" class=""MaxLimit"" style=""display: none; position: absolute; z-index: 1000; border-radius: 25px 25px 25px 25px; box-shadow: 0px 1px 5px 2px rgb(252, 232, 8);"">" & vbCrLf & "            </div>" & vbCrLf & "            ")
             parameterContainer.Controls(5).RenderControl(__w)
@@ -396,25 +396,25 @@ Namespace ASP
             __w.Write(Date.Now.ToString("hh:mm tt", CultureInfo.InvariantCulture))
             __w.Write("</span>" & vbCrLf & "            </div>" & vbCrLf & "            <div style=""float: left; margin-left: 10px;"">" & vbCrLf & "                <div style=""display: inline-block;margin-top: 3px;"">" & vbCrLf & "                        ")
             parameterContainer.Controls(7).RenderControl(__w)
-            Me.WriteUTF8ResourceString(__w, 32615, 482, True)
+            Me.WriteUTF8ResourceString(__w, 836, 151, True)
             ' Session("UserRealName") must be present: ToString on a missing key throws
             ' NullReferenceException. IIf evaluates both branches, so UserName is read as well. A
             ' blank or whitespace-only real name falls back to UserName. ProperCase turns "ward
             ' nurse" into "Ward Nurse".
             __w.Write(StrConv(CStr(IIf(Me.Session("UserRealName").ToString().Trim().Length > 0, Me.Session("UserRealName"), Me.Session("UserName"))), VbStrConv.ProperCase))
-            Me.WriteUTF8ResourceString(__w, 33097, 340, True)
+            Me.WriteUTF8ResourceString(__w, 987, 113, True)
             ' The same name is written a second time. Keep this expression in step with the one
             ' above.
             __w.Write(StrConv(CStr(IIf(Me.Session("UserRealName").ToString().Trim().Length > 0, Me.Session("UserRealName"), Me.Session("UserName"))), VbStrConv.ProperCase))
             __w.Write("</span><br />" & vbCrLf & "                        <span class=""TextNormal"">" & vbCrLf & "                            ")
             __w.Write(StrConv(CStr(Me.Session("Designation")), VbStrConv.ProperCase))
-            Me.WriteUTF8ResourceString(__w, 33437, 329, True)
+            Me.WriteUTF8ResourceString(__w, 1100, 28, True)
             parameterContainer.Controls(8).RenderControl(__w)
             __w.Write(vbCrLf & "                ")
             parameterContainer.Controls(9).RenderControl(__w)
             __w.Write(vbCrLf & "            </div>" & vbCrLf & "        </div>" & vbCrLf & "        ")
             parameterContainer.Controls(10).RenderControl(__w)
-            Me.WriteUTF8ResourceString(__w, 33766, 319, True)
+            Me.WriteUTF8ResourceString(__w, 1128, 114, True)
             parameterContainer.Controls(11).RenderControl(__w)
             __w.Write(vbCrLf & "        </div>" & vbCrLf & "        </div>" & vbCrLf & "         ")
             parameterContainer.Controls(12).RenderControl(__w)
@@ -425,7 +425,7 @@ Namespace ASP
             __w.Write(Global.AssemblyInfo.GetLicenseType())
             __w.Write("'>" & vbCrLf & "            <p>" & vbCrLf & "               ")
             __w.Write(Global.AssemblyInfo.GetApplicationFooterNote())
-            Me.WriteUTF8ResourceString(__w, 34085, 1004, True)
+            Me.WriteUTF8ResourceString(__w, 1242, 41, True)
             parameterContainer.Controls(14).RenderControl(__w)
             __w.Write(vbCrLf & "        <div id=""NursingStationSelect"" title=""Select Outlet"" style=""display: none"">" & vbCrLf & "            <table width=""100%"">" & vbCrLf & "                <tr>" & vbCrLf & "                    <td width=""100%"">" & vbCrLf & "                        ")
             ' The outlet dropdown sits inside the hidden NursingStationSelect div titled "Select

@@ -3,10 +3,6 @@ Namespace ASP
     Public Class uicomponents_toolbar_ascx
         Inherits Global.System.Web.UI.UserControl
 
-        Public Sub New()
-            Me.AppRelativeVirtualPath = "~/UIComponents/ToolBar.ascx"
-        End Sub
-
         Public Property Autohide As Boolean
 
         Public Property ShowCaption As Boolean
