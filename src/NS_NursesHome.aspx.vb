@@ -277,6 +277,11 @@ Partial Public Class NS_NursesHome
         End If
         ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), DateTime.Now.ToString("yyyyMMddHHmmss") & Rnd(1500), Script, True)
     End Sub
+    Protected Sub DdlOutLet_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles DdlOutLet.SelectedIndexChanged
+        Session("OutletCode") = DdlOutLet.SelectedValue
+        LoadNSSettings()
+        Response.Redirect(Request.RawUrl)
+    End Sub
     Private Sub LoadNSSettings()
         Try
             Dim ObjSettings As New NurseStationDto

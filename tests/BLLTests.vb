@@ -1,5 +1,3 @@
-Imports Cylaza.Sysatro.CAS.Core
-
 Public Class BLLTests
     Implements IClassFixture(Of TestDatabase)
 

@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 <Collection("Site")>
 Public Class HomePageTests
     Private Const Nurse As String = "UserCode=U1&UserName=nurse1&UserRealName=mary+jones&Designation=staff+nurse&HoCode=H1"

@@ -1,7 +1,3 @@
-Imports System.Net
-Imports System.Net.Http
-Imports System.Text.RegularExpressions
-
 ''' <summary>
 ''' The site, started with serve/site.sh on its own ports for the tests that use it as a browser would.
 ''' </summary>

@@ -330,6 +330,7 @@ Namespace ASP
             ' precedence.
             dropDown.ApplyStyleSheetSkin(Me.Page)
             dropDown.ID = "DdlOutLet"
+            dropDown.AutoPostBack = True
             CType(dropDown, IAttributeAccessor).SetAttribute("class", "chooseCombo")
             CType(dropDown, IAttributeAccessor).SetAttribute("Style", "width: 100%;")
             Return dropDown
