@@ -219,12 +219,13 @@ Partial Public Class NS_NursesHome
             Next
             If currentMenuGroup > 0 Then
                 MenuHtml.AppendLine("</article>")
+                MenuHtml.AppendLine("</div>")
             End If
             If DtMenu.Rows.Count > 0 Then
                 Me.menuContainer.InnerHtml = MenuHtml.ToString
                 Me.divHomeMenu.Visible = True
             Else
-                Me.menuContainer.InnerHtml = "<div style='margin-top:10px;padding-left:10px;font-size:12px;'>There is no menu available for you. You have no rights !<div>"
+                Me.menuContainer.InnerHtml = "<div style='margin-top:10px;padding-left:10px;font-size:12px;'>There is no menu available for you. You have no rights !</div>"
                 Me.divHomeMenu.Visible = False
             End If
             Me.ToolBar1.ToolButtonList = ButtonList
