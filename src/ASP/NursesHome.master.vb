@@ -122,24 +122,14 @@ Namespace ASP
 
         Private Function __BuildControl__control2() As HtmlHead
             Dim headCtl As New HtmlHead("head")
-            Dim meta As HtmlMeta = __BuildControl__control3()
-            Dim pageTitle As HtmlTitle
-            Dim iconLink, emrStyleLink, nsStyleLink, jqueryStyleLink As HtmlLink
-            Dim headHolder As ContentPlaceHolder
             Dim parser As IParserAccessor = headCtl
-            parser.AddParsedSubObject(meta)
-            pageTitle = __BuildControl__control4()
-            parser.AddParsedSubObject(pageTitle)
-            iconLink = __BuildControl__control5()
-            parser.AddParsedSubObject(iconLink)
-            emrStyleLink = __BuildControl__control6()
-            parser.AddParsedSubObject(emrStyleLink)
-            nsStyleLink = __BuildControl__control7()
-            parser.AddParsedSubObject(nsStyleLink)
-            jqueryStyleLink = __BuildControl__control8()
-            parser.AddParsedSubObject(jqueryStyleLink)
-            headHolder = __BuildControlhead()
-            parser.AddParsedSubObject(headHolder)
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControl__control5())
+            parser.AddParsedSubObject(__BuildControl__control6())
+            parser.AddParsedSubObject(__BuildControl__control7())
+            parser.AddParsedSubObject(__BuildControl__control8())
+            parser.AddParsedSubObject(__BuildControlhead())
             ' Once a render delegate is set, only the children the delegate renders by index reach
             ' the output.
             headCtl.SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control2))
@@ -340,9 +330,8 @@ Namespace ASP
             Dim formCtl As New HtmlForm()
             form1 = formCtl
             formCtl.ID = "form1"
-            Dim alertCtl As uicomponents_alerts_ascx = __BuildControlalert1()
             Dim parser As IParserAccessor = formCtl
-            parser.AddParsedSubObject(alertCtl)
+            parser.AddParsedSubObject(__BuildControlalert1())
             parser.AddParsedSubObject(__BuildControllblHospital())
             parser.AddParsedSubObject(__BuildControllblHospitalAddress())
             parser.AddParsedSubObject(__BuildControllblModuleTitle())
@@ -436,17 +425,13 @@ Namespace ASP
         End Sub
 
         Private Sub __BuildControlTree(__ctrl As ns_nurseshome_master)
-            Dim headCtl As HtmlHead
-            Dim formCtl As HtmlForm
             Dim parser As IParserAccessor = __ctrl
             ' The doctype is emitted before anything else, since browsers only honour it as the
             ' first markup.
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            headCtl = __BuildControl__control2()
-            parser.AddParsedSubObject(headCtl)
+            parser.AddParsedSubObject(__BuildControl__control2())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    "))
-            formCtl = __BuildControlform1()
-            parser.AddParsedSubObject(formCtl)
+            parser.AddParsedSubObject(__BuildControlform1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf))
         End Sub
 
